@@ -133,7 +133,7 @@ Public Class MainFormTests
                                                           client.GetStream().Write(answer, 0, answer.Length)
                                                       End Using
                                                   Loop
-                                              Catch ex As SocketException
+                                              Catch ex As Exception
                                               End Try
                                           End Sub) With {.IsBackground = True}
         serve.Start()
