@@ -8,7 +8,10 @@ Public Class PortalFixture
     Private ReadOnly portal As Process
 
     Public Sub New()
-        Dim port As Integer = FreePort()
+        Dim free As New TcpListener(IPAddress.Loopback, 0)
+        free.Start()
+        Dim port As Integer = CType(free.LocalEndpoint, IPEndPoint).Port
+        free.Stop()
         Dim start As New ProcessStartInfo("mono", """" & Path.Combine(Path.GetDirectoryName(GetType(PortalFixture).Assembly.Location), "portal.exe") & """ " & port) With {
             .UseShellExecute = False, .RedirectStandardOutput = True}
         portal = Process.Start(start)
@@ -33,13 +36,6 @@ Public Class PortalFixture
         GetType(Mono.WebKit.WebBrowser).Assembly.GetName()
         Environment.SetEnvironmentVariable("MONO_BROWSER_ENGINE", "webkit")
     End Sub
-
-    Public Shared Function FreePort() As Integer
-        Dim listener As New TcpListener(IPAddress.Loopback, 0)
-        listener.Start()
-        FreePort = CType(listener.LocalEndpoint, IPEndPoint).Port
-        listener.Stop()
-    End Function
 
     Public Sub Dispose() Implements IDisposable.Dispose
         portal.Kill()
@@ -150,7 +146,6 @@ Public Class MainFormTests
         Assert.Equal("Ready", form.ToolStripStatusLabel1.Text)
         Assert.True(form.WebBrowser1.Visible)
         Assert.False(form.pLoading.Visible)
-        form.tURL.Text = "a b"
         GetType(Form).GetMethod("ProcessDialogKey", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(form, {Keys.Enter})
         Assert.True(Requested("/tools/dns/a%20b?html&"))
         Go(form, "")
