@@ -149,8 +149,10 @@ Public Class mainForm
         End If
 
         Dim i As Integer
-        For i = 0 To tURL.Items.Count - 1
-            SaveSetting(m_ApplicationName, "MruList", "URL" & i, tURL.Items(i).ToString())
+        ' LoadMruList reads only URL0 to URL29, so only the last 30 entries, the most recent, are saved.
+        Dim first As Integer = Math.Max(0, tURL.Items.Count - 30)
+        For i = first To tURL.Items.Count - 1
+            SaveSetting(m_ApplicationName, "MruList", "URL" & (i - first), tURL.Items(i).ToString())
         Next
     End Sub
 

@@ -173,6 +173,10 @@ Public Class MainFormTests
 
     <Fact>
     Public Sub ClosingSavesTheHistoryForTheNextStart()
+        ' A full history: 30 entries, as many as a start reads back.
+        For i As Integer = 0 To 29
+            SaveSetting("frag.co.uk tools", "MruList", "URL" & i, "old" & i & ".example")
+        Next
         Dim first As mainForm = ShowForm()
         Go(first, "kept.example")
         first.Close()
