@@ -64,10 +64,6 @@ Module Portal
         Else
             lines = Parts(input)
         End If
-        Dim link As Uri = Nothing
-        If Uri.TryCreate(input, UriKind.Absolute, link) AndAlso (link.Scheme = Uri.UriSchemeHttp OrElse link.Scheme = Uri.UriSchemeHttps) Then
-            lines &= "<p><a href=""" & WebUtility.HtmlEncode(link.AbsoluteUri) & """>" & WebUtility.HtmlEncode(input) & "</a></p>"
-        End If
         Return "<html><head><title>" & title & "</title></head><body><h1>" & title & ": " & WebUtility.HtmlEncode(input) & "</h1>" & lines & "</body></html>"
     End Function
 
