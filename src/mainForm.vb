@@ -35,16 +35,16 @@ Public Class mainForm
         Try
             Dim initClient As New System.Net.WebClient
             Dim tabs As String = initClient.DownloadString("http://www.tools-portal.example/tools/tabslist")
-            Dim stab As Array = Split(tabs, ",")
+            Dim tabEntries As Array = Split(tabs, ",")
             With Me.TabControl1
                 .TabPages.Clear()
-                For Each str As Object In stab
-                    Dim nStr As Array = Split(str, "=")
-                    If nStr.Length = 2 Then
+                For Each tabEntry As Object In tabEntries
+                    Dim nameAndLabel As Array = Split(tabEntry, "=")
+                    If nameAndLabel.Length = 2 Then
                         ' An entry such as "key=Label" makes key the tab Name used in the tool
                         ' address and Label its caption. Entries without exactly one "=" are
                         ' skipped.
-                        .TabPages.Add(nStr(0).ToString.Trim, nStr(1).ToString.Trim)
+                        .TabPages.Add(nameAndLabel(0).ToString.Trim, nameAndLabel(1).ToString.Trim)
                     End If
                 Next
             End With
@@ -130,13 +130,13 @@ Public Class mainForm
     Private Sub LoadMruList()
 
         ' Fetch 30 list entries from the registry.
-        Dim list As String
+        Dim entry As String
         Dim idx As Integer
         ' Only URL0 to URL29 are read. Missing keys come back empty and are skipped.
         For idx = 0 To 29
             ' Insert a new entry into the Most-Recently-Used (MRU) list.
-            list = GetSetting(m_ApplicationName, "MruList", "URL" & idx, "")
-            If list.Length > 0 Then tURL.Items.Add(list)
+            entry = GetSetting(m_ApplicationName, "MruList", "URL" & idx, "")
+            If entry.Length > 0 Then tURL.Items.Add(entry)
         Next
     End Sub
 
