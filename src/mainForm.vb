@@ -18,7 +18,7 @@ Public Class mainForm
             ' The ts value joins hour, minute and second without padding, so 9:05:07 gives "957".
             ' It changes each second, so repeated loads use different addresses. The tab Name is
             ' the tool's path segment.
-            Dim htUri As New Uri("http://www.tools-portal.example/tools/" + TabControl1.SelectedTab.Name + "/" + Uri.EscapeUriString(tURL.Text) + "?html&nocache&nodirectlink&ts=" + TimeOfDay.Hour.ToString() + TimeOfDay.Minute.ToString() + TimeOfDay.Second.ToString() + "&source=dotnet&version=" + System.Windows.Forms.Application.ProductVersion.ToString())
+            Dim htUri As New Uri("http://www.tools-portal.example/tools/" + TabControl1.SelectedTab.Name + "/" + Uri.EscapeUriString(tURL.Text) + "?html&nocache&nodirectlink&ts=" + TimeOfDay.Hour.ToString() + TimeOfDay.Minute.ToString() + TimeOfDay.Second.ToString() + "&source=dotnet&version=" + System.Windows.Forms.Application.ProductVersion)
 
             WebBrowser1.Navigate(htUri)
             WebBrowser1.Parent = TabControl1.SelectedTab
@@ -35,20 +35,20 @@ Public Class mainForm
         Try
             Dim initClient As New System.Net.WebClient
             Dim tabs As String = initClient.DownloadString("http://www.tools-portal.example/tools/tabslist")
-            Dim tabEntries As Array = Split(tabs, ",")
+            Dim tabEntries As String() = Split(tabs, ",")
             With Me.TabControl1
                 .TabPages.Clear()
-                For Each tabEntry As Object In tabEntries
-                    Dim nameAndLabel As Array = Split(tabEntry, "=")
+                For Each tabEntry As String In tabEntries
+                    Dim nameAndLabel As String() = Split(tabEntry, "=")
                     If nameAndLabel.Length = 2 Then
                         ' An entry such as "key=Label" makes key the tab Name used in the tool
                         ' address and Label its caption. Entries without exactly one "=" are
                         ' skipped.
-                        .TabPages.Add(nameAndLabel(0).ToString.Trim, nameAndLabel(1).ToString.Trim)
+                        .TabPages.Add(nameAndLabel(0).Trim, nameAndLabel(1).Trim)
                     End If
                 Next
             End With
-            ToolStripStatusLabelVersion.Text = "v" + System.Windows.Forms.Application.ProductVersion.ToString
+            ToolStripStatusLabelVersion.Text = "v" + System.Windows.Forms.Application.ProductVersion
             loadTab()
             tURL.Select()
             LoadMruList()
