@@ -1,4 +1,4 @@
-' Each job of mainForm, with the portal stand-in on a free port of 127.0.0.1 as the proxy and the
+' What mainForm does, tested with the portal stand-in on a free port of 127.0.0.1 as the proxy and the
 ' browser engine stand-in selected, as stubs/start joins them.
 Public Class PortalFixture
     Implements IDisposable
